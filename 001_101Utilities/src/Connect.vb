@@ -46,7 +46,7 @@ Public Class Connect
             Try
                 commandObj = applicationObject.Commands.AddNamedCommand(addInInstance, _
                                 "ChangeCase", "Change Case", "Executes the command for 101Utilities", _
-                                True, 59)
+                                True, 59, New Object() {})
                 ' Position 1 puts the control at the top of the Tools menu.
                 commandBarControlObj = commandObj.AddControl(CType(applicationObject.CommandBars, Microsoft.Office.Core._CommandBars).Item("Tools"), 1)
             Catch ex As Exception
